@@ -893,12 +893,12 @@ Public Class CallList
             'Used to set the path to the current executable, used for saving DNC numbers
 
             Dim objAssemblyInfo As New AssemblyInfo
-            strAppPath = Replace(Replace(Replace(Replace(objAssemblyInfo.CodeBase, "file:///", ""), "/bin", ""), objAssemblyInfo.AsmName & ".exe", ""), "/", "\")
+            strAppPath = Replace(Replace(Replace(Replace(objAssemblyInfo.CodeBase, "file:///", ""), "/bin", ""), objAssemblyInfo.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
 
             '------------------------------------------------------------------------------------------------------------------
             'Used to set the input file name (without the ".csv") which is used in the output file(area code) (ex: "DNC_List_CA.txt")
 
-            intFileNamePosition = strFilePath.LastIndexOf("\")
+            intFileNamePosition = strFilePath.LastIndexOf(IO.Path.DirectorySeparatorChar)
             intPeriodPosition = strFilePath.LastIndexOf(".")
             If intPeriodPosition = -1 Then
                 intPeriodPosition = strFilePath.Length
@@ -909,8 +909,8 @@ Public Class CallList
             'Because the user can choose to run different lists at different times, however Scrub DNC will not run if the
             'DNC directory does not exist, this will check for it, and if it doesn't exist, it should create it.
 
-            If Directory.Exists(strAppPath & "DNC\") = False Then
-                Directory.CreateDirectory(strAppPath & "DNC\")
+            If Directory.Exists(strAppPath & "DNC" & IO.Path.DirectorySeparatorChar) = False Then
+                Directory.CreateDirectory(strAppPath & "DNC" & IO.Path.DirectorySeparatorChar)
             End If
 
             '--------------------------------------------------------------------------------------------------------
@@ -941,7 +941,7 @@ Public Class CallList
                         ' Files are opened for append, so later batches and later imports of the
                         ' same list add to the existing area-code file, for example
                         ' "DNC_List_CA.212".
-                        objOutputFile = New StreamWriter(strAppPath & "DNC\" & strFileName & "." & nCurrAreaCode, True)
+                        objOutputFile = New StreamWriter(strAppPath & "DNC" & IO.Path.DirectorySeparatorChar & strFileName & "." & nCurrAreaCode, True)
                         objOutputFile = TextWriter.Synchronized(objOutputFile)
                     End If
                     objOutputFile.WriteLine(nPhoneNumber.ToString)
@@ -1011,8 +1011,8 @@ Public Class CallList
 
         '-----------------------------------------------------------------------------------------------------------------
         Dim objAssembly As New AssemblyInfo
-        strAppPath = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", "\")
-        strTrueListDir = strAppPath & "DNC\"
+        strAppPath = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
+        strTrueListDir = strAppPath & "DNC" & IO.Path.DirectorySeparatorChar
 
         '-----------------------------------------------------------------------------------------------------------------
         objLists = New ArrayList
@@ -1109,7 +1109,7 @@ Public Class CallList
                             'there are lists to imported for this areacode
                             objLists = New ArrayList 'clean out lists
                             For Each strListFile In strFileSearch
-                                intFileName = strListFile.LastIndexOf("\")
+                                intFileName = strListFile.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
                                 strListFile = strListFile.Substring(intFileName + 1)
                                 ' nCurrAreaCode is Int16, so this resolves to the area-code
@@ -1254,11 +1254,11 @@ Public Class CallList
     End Sub
     Private Sub WriteLog(ByVal nAreaCode As Short, ByVal nDNCList As String)
         Dim objAssembly As New AssemblyInfo
-        Dim strAppPath As String = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", "\")
+        Dim strAppPath As String = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
         Dim strFileName As String
         Dim intFilePeriod, intFileSlash As Integer
         Try
-            intFileSlash = strFilePath.LastIndexOf("\")
+            intFileSlash = strFilePath.LastIndexOf(IO.Path.DirectorySeparatorChar)
             intFilePeriod = strFilePath.LastIndexOf(".")
             If intFilePeriod = -1 Then intFilePeriod = strFilePath.Length
             ' The log shows the list name without folder or extension; a path that fails to split
@@ -1278,11 +1278,11 @@ Public Class CallList
 
     Private Sub WriteLog(ByVal nClean As Long, ByVal nDNC As Long)
         Dim objAssembly As New AssemblyInfo
-        Dim strAppPath As String = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", "\")
+        Dim strAppPath As String = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
         Dim strFileName As String
         Dim intFilePeriod, intFileSlash As Integer
         Try
-            intFileSlash = strFilePath.LastIndexOf("\")
+            intFileSlash = strFilePath.LastIndexOf(IO.Path.DirectorySeparatorChar)
             intFilePeriod = strFilePath.LastIndexOf(".")
             If intFilePeriod = -1 Then intFilePeriod = strFilePath.Length
             strFileName = strFilePath.Substring(intFileSlash + 1, intFilePeriod - intFileSlash - 1)

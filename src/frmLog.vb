@@ -7,7 +7,7 @@ Public Class frmLog
             ' selection code below runs.
             TextBox1.Text = "Scrub DNC Pro - Scrubbing Log" & vbCrLf & "Generated: " & Now & vbCrLf & vbCrLf
             Dim asm As New AssemblyInfo
-            Dim ApplicationLocation As String = Replace(Replace(Replace(Replace(asm.CodeBase, "file:///", ""), "/bin", ""), asm.AsmName & ".exe", ""), "/", "\")
+            Dim ApplicationLocation As String = Replace(Replace(Replace(Replace(asm.CodeBase, "file:///", ""), "/bin", ""), asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             If System.IO.File.Exists(ApplicationLocation & "scrubbing.log") Then
 
                 Dim x As System.IO.TextReader = New System.IO.StreamReader(ApplicationLocation & "scrubbing.log")
@@ -16,8 +16,8 @@ Public Class frmLog
                 Dim txt As String
 
                 While Not strX Is Nothing
-                    strX = x.ReadLine
                     txt = txt & strX & vbCrLf
+                    strX = x.ReadLine
                 End While
                 TextBox1.Text &= txt
                 x.Close()
@@ -45,7 +45,7 @@ Public Class frmLog
 
 #Region "Menu Functions"
 
-    Private Sub mnuEdit_Popup(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuEdit_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEdit.Popup
         ' When the active control is not a TextBox, the items keep whatever state they had before.
         If TypeOf Me.ActiveControl Is TextBox Then
             Dim iData As IDataObject = Clipboard.GetDataObject
@@ -173,7 +173,7 @@ Public Class frmLog
                 Dim asm As New AssemblyInfo
                 ' This must build the same path as frmLog_Load, so that the file deleted is the
                 ' file that was shown.
-                Dim ApplicationLocation As String = Replace(Replace(Replace(Replace(asm.CodeBase, "file:///", ""), "/bin", ""), asm.AsmName & ".exe", ""), "/", "\")
+                Dim ApplicationLocation As String = Replace(Replace(Replace(Replace(asm.CodeBase, "file:///", ""), "/bin", ""), asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
                 ' File.Delete does not throw when the file is already gone. If it throws for any
                 ' other reason, the Catch runs and the form stays open.
                 System.IO.File.Delete(ApplicationLocation & "scrubbing.log")

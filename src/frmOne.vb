@@ -91,7 +91,7 @@ Partial Public Class frmOne
             'Load Settings from XML
             Dim Asm As AssemblyInfo = New AssemblyInfo
 
-            CodeBase = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", "\")
+            CodeBase = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             oXMLSettings = New myXMLSettings(Asm.AsmName, CodeBase & Asm.AsmName & ".xml")
 
             Dim SectionName As String, SectionNames As String()
@@ -231,16 +231,16 @@ Partial Public Class frmOne
     Private Function RemoveDNCList(ByVal nFileName As String) As Boolean
         Try
             Dim Asm As AssemblyInfo = New AssemblyInfo
-            Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", "\")
+            Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             Dim FileList As String()
 
-            Dim FileIndex As Integer = nFileName.LastIndexOf("\")
+            Dim FileIndex As Integer = nFileName.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim ExtensionIndex As Integer = nFileName.LastIndexOf(".")
             ' With no dot in the name, the whole text after the last backslash becomes the
             ' base name. With no backslash, FileIndex is -1 and the name starts at 0.
             If ExtensionIndex = -1 Then ExtensionIndex = nFileName.Length
             'Remove from xml
-            Dim strDNCPath As String = CodeBase & "DNC\"
+            Dim strDNCPath As String = CodeBase & "DNC" & IO.Path.DirectorySeparatorChar
             Dim strName As String = nFileName.Substring(FileIndex + 1, (ExtensionIndex - FileIndex - 1))
             FileList = IO.Directory.GetFiles(strDNCPath, strName & ".*")
             Dim File As String
@@ -248,7 +248,9 @@ Partial Public Class frmOne
                 IO.File.Delete(File)
             Next File
 
-            oXMLSettings.DeleteSection(nFileName)
+            For Each SectionName As String In oXMLSettings.GetSectionNames
+                If oXMLSettings.GetSettingStr(SectionName, "FileName", "") = nFileName Then oXMLSettings.DeleteSection(SectionName)
+            Next
             ' A new settings object is created from the same file after the section delete.
             oXMLSettings = New myXMLSettings(Asm.AsmName, CodeBase & "" & Asm.AsmName & ".xml")
             If lstDNCLists.Items.Count > 0 AndAlso txtListToScrub.Text.Length > 0 Then
@@ -368,6 +370,7 @@ Partial Public Class frmOne
             If IO.File.GetLastWriteTime(nFileName) > nDateModified.AddSeconds(1) Then
                 'File modified since setting was done
                 MessageBox.Show("The following file has been modified since last time, please re-highlight the phone number:" & vbCrLf & nFileName, "File Changed", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                RemoveDNCList(nFileName)
                 Return AddDNCList(nFileName)
             End If
 
@@ -428,6 +431,7 @@ Partial Public Class frmOne
             If IO.File.GetLastWriteTime(nFileName) > nDateModified.AddSeconds(1) Then
                 'File modified since setting was done
                 MessageBox.Show("The following file has been modified since last time, please re-highlight the phone number:" & vbCrLf & nFileName, "File Changed", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                RemoveDNCList(nFileName)
                 Return AddDNCList(nFileName)
             End If
 
@@ -567,6 +571,27 @@ Partial Public Class frmOne
     End Sub
 
     ''' <summary>
+    ''' Scrubs the chosen list on a background thread; OnScrubComplete shows the results.
+    ''' </summary>
+    Private Sub btnScrub_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            StatusBarPanel1.Text = "   Scrubbing List..."
+            DisableForm()
+
+            AddHandler ListToScrub.ScrubComplete, AddressOf OnScrubComplete
+            AddHandler ListToScrub.ReportStatus, AddressOf OnReportStatus
+            StatusBar1.ProgressBarVisible = True
+
+            ' Start Thread
+            Dim thrScrub As New System.Threading.Thread(AddressOf ListToScrub.Scrub)
+            thrScrub.Start()
+        Catch
+            MessageBox.Show("The Following Error Has Occured:" & vbCrLf & vbCrLf & Err.Description & vbCrLf & vbCrLf & "Please report this error to Example Vendor by calling (555) 010-0199.  Scrub DNC Pro will now exit.", "Error Scrubbing List", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Replaces the caller's CallList with the newly chosen file. Returns False only when the
     ''' file dialog is cancelled.
     ''' </summary>
@@ -690,7 +715,7 @@ Partial Public Class frmOne
         Try
             'View Log File
             Dim Asm As AssemblyInfo = New AssemblyInfo
-            Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", "\")
+            Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             ' A missing log file is reported as an empty log.
             If IO.File.Exists(CodeBase & "scrubbing.log") Then
                 Dim LogForm As frmLog
@@ -711,7 +736,7 @@ Partial Public Class frmOne
             Response = MessageBox.Show("Are you sure you wish to clear your log file?" & vbCrLf & "Clicking ""Yes"" will permanantly delete your log file.", "Clear Log?", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
             If Response = DialogResult.Yes Then
                 Dim Asm As AssemblyInfo = New AssemblyInfo
-                Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", "\")
+                Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
                 ' File.Delete does not throw when the file does not exist.
                 IO.File.Delete(CodeBase & "scrubbing.log")
             End If
@@ -741,7 +766,7 @@ Partial Public Class frmOne
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Dim Asm As AssemblyInfo = New AssemblyInfo
-        Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", "\")
+        Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), "" & Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
         ' The help file is expected in the same base folder as the settings file.
         System.Windows.Forms.Help.ShowHelp(Me, CodeBase & "ProHelp.chm")
     End Sub

@@ -127,7 +127,7 @@ Partial Public Class frmResults
         Try
 
             Dim asmName As New AssemblyInfo
-            Dim curDir As String = Replace(Replace(Replace(Replace(asmName.CodeBase, "file:///", ""), "/bin", ""), asmName.AsmName & ".exe", ""), "/", "\")
+            Dim curDir As String = Replace(Replace(Replace(Replace(asmName.CodeBase, "file:///", ""), "/bin", ""), asmName.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             Dim assForm As frmLog
 
             If System.IO.File.Exists(curDir & "scrubbing.log") Then

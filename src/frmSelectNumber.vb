@@ -47,7 +47,7 @@ Public Class frmSelectNumber
             ' Reads at most five lines and stops early when ReadLine returns Nothing at end of
             ' file.
             Do While intCount < 5 And Not line Is Nothing
-                Me.txtSampleData.Text = Me.txtSampleData.Text + line + Chr(13) + Chr(10)
+                Me.txtSampleData.Text = Me.txtSampleData.Text + line + Chr(10)
                 intCount = intCount + 1
                 line = tr.ReadLine
             Loop

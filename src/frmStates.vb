@@ -14,7 +14,7 @@ Public Class frmStates
         Dim AsmInfo As New AssemblyInfo
         Dim strAppPath As String
 
-        strAppPath = Replace(Replace(Replace(Replace(AsmInfo.CodeBase, "file:///", ""), "/bin", ""), AsmInfo.AsmName & ".exe", ""), "/", "\")
+        strAppPath = Replace(Replace(Replace(Replace(AsmInfo.CodeBase, "file:///", ""), "/bin", ""), AsmInfo.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
 
         dtTable = New CSVDataTable
         dtTable.ParseCSVFile(strAppPath & "states.csv")
