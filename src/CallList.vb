@@ -1220,8 +1220,11 @@ Public Class CallList
                             If intPosCounter > PhoneNumberCache Then Exit Do
                         Loop
 
-                        objCleanStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
-                        objStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
+                        ' The last pass reads no lines and adds no second notice.
+                        If intListTotalLineCount > 0 Then
+                            objCleanStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
+                            objStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
+                        End If
                     Else
                         intPosCounter = 0
                         Do While arrNewListNumbers(intPosCounter) IsNot Nothing

@@ -102,6 +102,9 @@ Public Class frmSelectNumber
                                 "commas, or quotation marks."
             End If
 
+            ' Mono's RichTextBox raises no SelectionChanged for a selection set in code, so Finish
+            ' is set from the found number here.
+            txtSampleData_SelectionChanged(Me, EventArgs.Empty)
             ' When no number was found, the selection is still on the last highlighted delimiter,
             ' so Finish starts disabled.
             If Me.txtSampleData.SelectionLength < 10 OrElse Me.IsPhoneNumber(Me.txtSampleData.SelectedText) = False Then Me.btnOK.Enabled = False
