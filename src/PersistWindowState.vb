@@ -12,6 +12,7 @@ Public Class PersistWindowState
 
     Private WithEvents m_parent As Form
     Private m_regPath As String
+    Private m_loaded As Boolean
 
     Public Property Parent() As Form
         Get
@@ -40,9 +41,14 @@ Public Class PersistWindowState
         End If
         RaiseEvent LoadStateEvent(Me, key)
         key.Close()
+        m_loaded = True
     End Sub
 
+    ''' <summary>
+    ''' A form closed before its state was restored keeps the state saved before.
+    ''' </summary>
     Private Sub OnClosed(ByVal sender As Object, ByVal e As EventArgs) Handles m_parent.Closed
+        If Not m_loaded Then Exit Sub
         Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey(m_regPath)
         ' The bounds a maximized or minimized window comes back to are the ones kept.
         Dim rctBounds As Rectangle = m_parent.Bounds

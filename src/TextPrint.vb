@@ -6,12 +6,13 @@ Imports System.Drawing.Printing
 Public Class TextPrint
     Inherits PrintDocument
 
-    Private m_text As String
+    Private m_lines As String()
     Private m_font As Font = New Font("Tahoma", 8)
-    Private m_offset As Integer
+    Private m_line As Integer
+    Private m_column As Integer
 
     Public Sub New(ByVal text As String)
-        m_text = text
+        m_lines = text.Replace(vbCrLf, vbLf).Split(CChar(vbLf))
     End Sub
 
     Public Property Font() As Font
@@ -25,21 +26,38 @@ Public Class TextPrint
 
     Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)
         MyBase.OnBeginPrint(e)
-        m_offset = 0
+        m_line = 0
+        m_column = 0
     End Sub
 
     ''' <summary>
-    ''' Fills the page's margins with as much of the rest of the text as fits, whole lines only.
+    ''' Prints the next lines down the page's margins; a page takes at least one line. Each line is
+    ''' drawn at a point, cut where it fits the margins' width and carried on below.
     ''' </summary>
     Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
         MyBase.OnPrintPage(e)
-        Dim intChars, intLines As Integer
-        Dim strRest As String = m_text.Substring(m_offset)
-        Dim objFormat As New StringFormat(StringFormatFlags.LineLimit)
-        e.Graphics.MeasureString(strRest, m_font, New SizeF(e.MarginBounds.Width, e.MarginBounds.Height), objFormat, intChars, intLines)
-        e.Graphics.DrawString(strRest.Substring(0, intChars), m_font, Brushes.Black, e.MarginBounds, objFormat)
-        m_offset += intChars
-        e.HasMorePages = m_offset < m_text.Length
+        ' Mono's printer graphics takes display units (1/100 inch) for points, so the page is drawn
+        ' in points, the margins converted.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim rctMargins As New RectangleF(e.MarginBounds.Left * 0.72F, e.MarginBounds.Top * 0.72F, e.MarginBounds.Width * 0.72F, e.MarginBounds.Height * 0.72F)
+        Dim sngHeight As Single = m_font.GetHeight(e.Graphics)
+        Dim sngTop As Single = rctMargins.Top
+        Do While m_line < m_lines.Length AndAlso (sngTop + sngHeight <= rctMargins.Bottom OrElse sngTop = rctMargins.Top)
+            Dim strRest As String = m_lines(m_line).Substring(m_column)
+            Dim intChars As Integer = strRest.Length
+            Do While intChars > 1 AndAlso e.Graphics.MeasureString(strRest.Substring(0, intChars), m_font).Width > rctMargins.Width
+                intChars -= 1
+            Loop
+            e.Graphics.DrawString(strRest.Substring(0, intChars), m_font, Brushes.Black, rctMargins.Left, sngTop)
+            sngTop += sngHeight
+            If intChars < strRest.Length Then
+                m_column += intChars
+            Else
+                m_line += 1
+                m_column = 0
+            End If
+        Loop
+        e.HasMorePages = m_line < m_lines.Length
     End Sub
 
 End Class

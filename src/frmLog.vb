@@ -49,8 +49,9 @@ Public Class frmLog
         ' When the active control is not a TextBox, the items keep whatever state they had before.
         If TypeOf Me.ActiveControl Is TextBox Then
             Dim iData As IDataObject = Clipboard.GetDataObject
-            ' Paste is enabled only when the clipboard holds a string.
-            mnuPaste.Enabled = iData.GetDataPresent(GetType(String))
+            ' Paste is enabled only when the clipboard holds a string. Under Mono an empty clipboard
+            ' gives no data object at all.
+            mnuPaste.Enabled = iData IsNot Nothing AndAlso iData.GetDataPresent(GetType(String))
             With CType(Me.ActiveControl, TextBox)
                 If Len(.SelectedText) > 0 Then
                     mnuCut.Enabled = True
@@ -74,7 +75,7 @@ Public Class frmLog
     Private Sub cmnuEdit_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuEdit.Popup
         If TypeOf Me.ActiveControl Is TextBox Then
             Dim iData As IDataObject = Clipboard.GetDataObject
-            cmnuPaste.Enabled = iData.GetDataPresent(GetType(String))
+            cmnuPaste.Enabled = iData IsNot Nothing AndAlso iData.GetDataPresent(GetType(String))
             With CType(Me.ActiveControl, TextBox)
                 If Len(.SelectedText) > 0 Then
                     cmnuCut.Enabled = True
