@@ -1,11 +1,7 @@
-''' <summary>
-''' Fills a shared image list with file icons, one per file extension.
-''' </summary>
 Public Class IconListManager
 
     Private m_imageList As ImageList
     Private m_iconSize As IconReader.IconSize
-    Private m_iconReader As New IconReader
     Private m_extensions As New Hashtable
 
     Public Sub New(ByVal imageList As ImageList, ByVal iconSize As IconReader.IconSize)
@@ -13,13 +9,10 @@ Public Class IconListManager
         m_iconSize = iconSize
     End Sub
 
-    ''' <summary>
-    ''' Returns the index of the icon for the file's extension, adding it on first use.
-    ''' </summary>
     Public Function AddFileIcon(ByVal filePath As String) As Integer
         Dim strExtension As String = IO.Path.GetExtension(filePath).ToLower
         If Not m_extensions.ContainsKey(strExtension) Then
-            m_imageList.Images.Add(m_iconReader.GetFileIcon(filePath, m_iconSize, False))
+            m_imageList.Images.Add(New IconReader().GetFileIcon(filePath, m_iconSize, False))
             m_extensions.Add(strExtension, m_imageList.Images.Count - 1)
         End If
         Return CInt(m_extensions(strExtension))

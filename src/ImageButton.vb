@@ -1,10 +1,7 @@
-''' <summary>
-''' A button that shows an image beside its text. FlatStyle.System leaves Button.Image undrawn, so
-''' SetImage switches the button to the standard style, which draws the image at ImageAlign.
-''' </summary>
 Public Class ImageButton
     Inherits Button
 
+    ' FlatStyle.System draws no Button.Image; the standard style draws it at ImageAlign.
     Public Sub SetImage(ByVal image As Bitmap)
         Me.FlatStyle = FlatStyle.Standard
         Me.Image = image

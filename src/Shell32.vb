@@ -1,8 +1,5 @@
 Imports System.Runtime.InteropServices
 
-''' <summary>
-''' The Windows shell's file information call, as IconReader uses it.
-''' </summary>
 Public Class Shell32
 
     Public Const SHGFI_ICON As Integer = &H100

@@ -49,8 +49,7 @@ Public Class frmLog
         ' When the active control is not a TextBox, the items keep whatever state they had before.
         If TypeOf Me.ActiveControl Is TextBox Then
             Dim iData As IDataObject = Clipboard.GetDataObject
-            ' Paste is enabled only when the clipboard holds a string. Under Mono an empty clipboard
-            ' gives no data object at all.
+            ' Paste is enabled only when the clipboard holds a string (Mono: Nothing when empty).
             mnuPaste.Enabled = iData IsNot Nothing AndAlso iData.GetDataPresent(GetType(String))
             With CType(Me.ActiveControl, TextBox)
                 If Len(.SelectedText) > 0 Then

@@ -570,25 +570,14 @@ Partial Public Class frmOne
         End If
     End Sub
 
-    ''' <summary>
-    ''' Scrubs the chosen list on a background thread; OnScrubComplete shows the results.
-    ''' </summary>
     Private Sub btnScrub_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Try
-            StatusBarPanel1.Text = "   Scrubbing List..."
-            DisableForm()
-
-            AddHandler ListToScrub.ScrubComplete, AddressOf OnScrubComplete
-            AddHandler ListToScrub.ReportStatus, AddressOf OnReportStatus
-            StatusBar1.ProgressBarVisible = True
-
-            ' Start Thread
-            Dim thrScrub As New System.Threading.Thread(AddressOf ListToScrub.Scrub)
-            thrScrub.Start()
-        Catch
-            MessageBox.Show("The Following Error Has Occured:" & vbCrLf & vbCrLf & Err.Description & vbCrLf & vbCrLf & "Please report this error to Example Vendor by calling (555) 010-0199.  Scrub DNC Pro will now exit.", "Error Scrubbing List", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Me.Close()
-        End Try
+        StatusBarPanel1.Text = "   Scrubbing List..."
+        DisableForm()
+        AddHandler ListToScrub.ScrubComplete, AddressOf OnScrubComplete
+        AddHandler ListToScrub.ReportStatus, AddressOf OnReportStatus
+        StatusBar1.ProgressBarVisible = True
+        Dim thrScrub As New System.Threading.Thread(AddressOf ListToScrub.Scrub)
+        thrScrub.Start()
     End Sub
 
     ''' <summary>

@@ -102,8 +102,7 @@ Public Class frmSelectNumber
                                 "commas, or quotation marks."
             End If
 
-            ' Mono's RichTextBox raises no SelectionChanged for a selection set in code, so Finish
-            ' is set from the found number here.
+            ' Mono raises no SelectionChanged for a selection set in code.
             txtSampleData_SelectionChanged(Me, EventArgs.Empty)
             ' When no number was found, the selection is still on the last highlighted delimiter,
             ' so Finish starts disabled.
