@@ -8,10 +8,7 @@ Public Class ProgressStatus
         Me.Controls.Add(progressBar)
     End Sub
 
-    Public Property ProgressBarVisible() As Boolean
-        Get
-            Return progressBar.Visible
-        End Get
+    Public WriteOnly Property ProgressBarVisible() As Boolean
         Set(ByVal Value As Boolean)
             progressBar.Visible = Value
         End Set

@@ -16,7 +16,7 @@ Public Class TextPrint
         m_column = 0
     End Sub
 
-    ' Mono's printer graphics takes 1/100 inches for points, so this draws in points.
+    ' Mono's printers take 1/100 inches for points: this draws in points.
     Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
         e.Graphics.PageUnit = GraphicsUnit.Point
         Dim sngLeft As Single = e.MarginBounds.Left * 0.72F, sngWidth As Single = e.MarginBounds.Width * 0.72F

@@ -576,8 +576,7 @@ Partial Public Class frmOne
         AddHandler ListToScrub.ScrubComplete, AddressOf OnScrubComplete
         AddHandler ListToScrub.ReportStatus, AddressOf OnReportStatus
         StatusBar1.ProgressBarVisible = True
-        Dim thrScrub As New System.Threading.Thread(AddressOf ListToScrub.Scrub)
-        thrScrub.Start()
+        Call New System.Threading.Thread(AddressOf ListToScrub.Scrub).Start()
     End Sub
 
     ''' <summary>

@@ -38,6 +38,22 @@ Public Class FormTests
         Assert.Equal({DataFolder & "DNC/texas.713"}, Directory.GetFiles(DataFolder & "DNC"))
     End Sub
 
+    Private Function ShowForm() As Form
+        ShowForm = New Form
+        Dim objState As New ScrubDNCPro.PersistWindowState With {.Parent = ShowForm, .RegistryPath = "Software\ScrubDNCPro Tests"}
+        ShowForm.Show()
+    End Function
+
+    <Fact>
+    Public Sub WindowComesBackWhereItWasLeft()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\ScrubDNCPro Tests", False)
+        With ShowForm()
+            .Bounds = New Rectangle(30, 40, 400, 300)
+            .Close()
+        End With
+        Assert.Equal(New Rectangle(30, 40, 400, 300), ShowForm().Bounds)
+    End Sub
+
     <Fact>
     Public Sub AreaCodeAndStateGridsShowTheirTables()
         File.Copy(DataFolder & "../src/areacodes.csv", DataFolder & "areacodes.csv", True)
