@@ -69,4 +69,37 @@ Public Class FormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub StartupRestoresAnUnchangedListWithItsSavedCount()
+        Dim strPath As String = WriteInput("texas.txt", "7135550101 SMITH", "2145550102 JONES")
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using MainForm As New ScrubDNCPro.frmOne
+            GetType(ScrubDNCPro.frmOne).GetField("mIconListManager", Flags).SetValue(MainForm, New ScrubDNCPro.IconListManager(MainForm.smallImageList, ScrubDNCPro.IconReader.IconSize.Small))
+            GetType(ScrubDNCPro.frmOne).GetMethod("AddDNCList", Flags, Nothing, {GetType(String), GetType(Integer), GetType(Integer), GetType(Integer), GetType(Date), GetType(Integer)}, Nothing).Invoke(MainForm, {strPath, 0, 10, 34, File.GetLastWriteTime(strPath), 1234})
+
+            Assert.Equal({strPath, "1,234"}, MainForm.lstDNCLists.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(objItem) objItem.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogEditMenuFollowsTheSelection()
+        File.WriteAllText(DataFolder & "scrubbing.log", "line")
+        Using LogForm As New ScrubDNCPro.frmLog
+            LogForm.Show()
+            Dim Popup As Reflection.MethodInfo = GetType(MenuItem).GetMethod("OnPopup", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Popup.Invoke(LogForm.mnuEdit, {EventArgs.Empty})
+            Assert.Equal({True, True}, {LogForm.mnuCopy.Enabled, LogForm.mnuCut.Enabled})
+
+            LogForm.TextBox1.SelectionLength = 0
+            Popup.Invoke(LogForm.mnuEdit, {EventArgs.Empty})
+            Assert.Equal({False, False}, {LogForm.mnuCopy.Enabled, LogForm.mnuCut.Enabled})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IconReaderGivesFileAndFolderIconsOfTheAskedSize()
+        Assert.Equal(New Size(16, 16), New ScrubDNCPro.IconReader().GetFileIcon("texas.txt", ScrubDNCPro.IconReader.IconSize.Small, False).Size)
+        Assert.Equal(New Size(32, 32), New ScrubDNCPro.IconReader().GetFolderIcon(ScrubDNCPro.IconReader.IconSize.Large, ScrubDNCPro.IconReader.FolderType.Open).Size)
+    End Sub
+
 End Class

@@ -15,6 +15,15 @@ Public Class ListTests
         Assert.Equal({"2145550102"}, File.ReadAllLines(DataFolder & "DNC/texas.214"))
     End Sub
 
+    <Fact>
+    Public Sub ContainsFindsOnlyNumbersInTheList()
+        Dim List As ScrubDNCPro.CallList = PickNumber(WriteInput("texas.txt", "7135550101 SMITH", "2145550102 JONES"))
+        List.DoNotImport = True
+        List.DetermineFormat()
+        Assert.True(List.Contains(2145550102))
+        Assert.False(List.Contains(2145550103))
+    End Sub
+
     Private Function Scrub(ByVal strPath As String) As ScrubDNCPro.ScrubEventArgs
         Dim List As ScrubDNCPro.CallList = PickNumber(strPath)
         List.DoNotImport = True
@@ -41,6 +50,20 @@ Public Class ListTests
             Assert.Contains("Area code 310 in ""calls"" was compared against ""west""", LogForm.TextBox1.Text)
             Assert.Contains("2 clean numbers were saved to ""calls_CLEAN"" and 3 DNC numbers were saved to ""calls_DNC"" of 5 total numbers.", LogForm.TextBox1.Text)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TrialWritesTheFirstHundredNumbersButCountsThemAll()
+        Dim Line = Function(k As Integer) "N," & (2125550000 + k)
+        ImportDNCList(WriteInput("east.csv", {"Name,Phone"}.Concat(Enumerable.Range(0, 120).Where(Function(k) k Mod 3 = 0).Select(Line)).ToArray()))
+
+        Dim objResult = Scrub(WriteInput("calls.csv", {"Name,Phone"}.Concat(Enumerable.Range(0, 120).Reverse().Select(Line)).ToArray()))
+
+        Assert.Equal({80, 40}, {objResult.Clean, objResult.DNC})
+        Dim arrClean As String() = File.ReadAllLines(InputFolder & "calls_CLEAN.csv"), arrDNC As String() = File.ReadAllLines(InputFolder & "calls_DNC.csv")
+        Assert.Contains("TRIAL VERSION", arrClean.Last)
+        Assert.Equal({"Name,Phone"}.Concat(Enumerable.Range(0, 100).Where(Function(k) k Mod 3 > 0).Select(Line)).Append(arrClean.Last), arrClean)
+        Assert.Equal({"Name,Phone"}.Concat(Enumerable.Range(0, 100).Where(Function(k) k Mod 3 = 0).Select(Line)).Append(arrClean.Last), arrDNC)
     End Sub
 
 End Class
