@@ -185,15 +185,16 @@ Public Class CallList
                         fs.Read(header, 0, 4)
 
                         ' EF BB BF is the UTF-8 mark, FF FE and FE FF are the UTF-16 marks, and 00
-                        ' 00 FE FF is the big-endian UTF-32 mark. Any of them yields
-                        ' Encoding.Unicode; files with no mark yield ASCII.
-                        If (header(0) = &HEF And header(1) = &HBB And header(2) = &HBF) _
-                            Or (header(0) = &HFF And header(1) = &HFE) _
-                            Or (header(0) = &HFE And header(1) = &HFF) _
-                            Or (header(0) = &H0 And header(1) = &H0 And header(2) = &HFE And header(3) = &HFF) Then
-
+                        ' 00 FE FF is the big-endian UTF-32 mark. Each yields its own encoding;
+                        ' files with no mark yield ASCII.
+                        If (header(0) = &HEF And header(1) = &HBB And header(2) = &HBF) Then
+                            objEncoding = Text.Encoding.UTF8
+                        ElseIf (header(0) = &HFF And header(1) = &HFE) Then
                             objEncoding = Text.Encoding.Unicode
-
+                        ElseIf (header(0) = &HFE And header(1) = &HFF) Then
+                            objEncoding = Text.Encoding.BigEndianUnicode
+                        ElseIf (header(0) = &H0 And header(1) = &H0 And header(2) = &HFE And header(3) = &HFF) Then
+                            objEncoding = New Text.UTF32Encoding(True, True)
                         Else
                             objEncoding = Text.Encoding.ASCII
 
@@ -204,6 +205,7 @@ Public Class CallList
                         objEncoding = Text.Encoding.ASCII
 
                     End If
+                    fs.Close()
 
                     Return objEncoding
 
@@ -249,6 +251,7 @@ Public Class CallList
     ''' Type empty.
     ''' </summary>
     Public Sub DetermineFormat()
+        Dim objTextReader As TextReader
         Try
             strType = ""
             strDelimiter = ""
@@ -280,7 +283,6 @@ Public Class CallList
 
                 'Open the list file, read the header line and the first non-header line
 
-                Dim objTextReader As TextReader
                 objTextReader = New StreamReader(strFilePath)
                 objTextReader = TextReader.Synchronized(objTextReader)
 
@@ -495,6 +497,7 @@ Public Class CallList
             intPositionEnd = Nothing
             intLength = Nothing
             boolHasHeader = False
+            If objTextReader IsNot Nothing Then objTextReader.Close()
 
             MessageBox.Show(Err.Source & " message (" & Err.Number & "): " & Err.Description)
             If DontImport Then
@@ -578,8 +581,9 @@ Public Class CallList
                                 ' A qualifier still open at the end of the line means the field
                                 ' contains a line break. The next physical line is joined with
                                 ' vbCrLf and scanning resumes where it stopped, so one record can
-                                ' consume several lines.
+                                ' consume several lines, up to the end of the file.
                                 If blnStartQuoteSet Then
+                                    If lstTextReader.Peek() = -1 Then Exit Do
                                     strLine &= vbCrLf & lstTextReader.ReadLine()
                                     intPreviousPosition = intNextPosition
                                 End If
@@ -744,6 +748,7 @@ Public Class CallList
                                 Next
 
                                 If blnStartQuoteSet Then
+                                    If dncTextReader.Peek() = -1 Then Exit Do
                                     strLine &= vbCrLf & dncTextReader.ReadLine()
                                     intPreviousPosition = intNextPosition
                                 End If
@@ -855,6 +860,7 @@ Public Class CallList
             ' matches.
             Array.Sort(arrPhoneNumbers, 0, intSubCount)
             If Array.BinarySearch(arrPhoneNumbers, 0, intSubCount, nPhoneNumber) >= 0 Then
+                dncTextReader.Close()
                 Return True
             End If
         Loop While intSubCount > 1
@@ -957,6 +963,7 @@ Public Class CallList
             Return intLength
 
         Catch
+            tmrProgress.Enabled = False
             MessageBox.Show("Import Message: " & Err.Description & vbCrLf & "line: " & Err.Erl)
         End Try
     End Function
@@ -1087,6 +1094,7 @@ Public Class CallList
                                     Loop
                                     objReader.Close()
                                 Catch
+                                    objReader.Close()
                                     strState = nCurrAreaCode.ToString & ",NOT VALID,NA,NA"
                                 End Try
 

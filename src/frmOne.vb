@@ -188,8 +188,10 @@ Partial Public Class frmOne
             ' MultiSelect is off, so index 0 is the only selection.
             If lstDNCLists.SelectedIndices(0) > -1 Then
                 ' Read the item text before RemoveAt, since the removal takes the item away.
-                RemoveDNCList(lstDNCLists.SelectedItems(0).Text)
+                ' RemoveDNCList then sets Scrub from the lists that are left.
+                Dim strFileName As String = lstDNCLists.SelectedItems(0).Text
                 lstDNCLists.Items.RemoveAt(lstDNCLists.SelectedIndices(0))
+                RemoveDNCList(strFileName)
             End If
         Catch
             MessageBox.Show("The Following Error Has Occured:" & vbCrLf & vbCrLf & Err.Description & vbCrLf & vbCrLf & "Please report this error to Example Vendor by calling (555) 010-0199.  Scrub DNC Pro will now exit.", "Error Removing List", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -404,7 +406,7 @@ Partial Public Class frmOne
     End Function
 
     ''' <summary>
-    ''' Startup reload runs on the calling thread and does not touch intDNCLoading or add event
+    ''' Startup reload runs on the calling thread and does not change intDNCLoading or add event
     ''' handlers. The record count shown comes from the saved nTotalLength, not from a new
     ''' count.
     ''' </summary>
@@ -448,7 +450,8 @@ Partial Public Class frmOne
 
             lstDNCLists.Items(List.Index).SubItems.Add(FormatNumber(nTotalLength, 0, TriState.False, TriState.False, TriState.True))
 
-            EnableForm()
+            ' An import still running in the background re-enables the form when it completes.
+            If intDNCLoading = 0 Then EnableForm()
             Return True
         Catch
             MessageBox.Show("The Following Error Has Occured:" & vbCrLf & vbCrLf & Err.Description & vbCrLf & vbCrLf & "Please report this error to Example Vendor by calling (555) 010-0199.  Scrub DNC Pro will now exit.", "Error Adding List", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -566,7 +569,7 @@ Partial Public Class frmOne
         If OpenFile(ListToScrub) Then
             txtListToScrub.Text = ListToScrub.FilePath
             Label3.Text = "List contains " & FormatNumber(ListToScrub.Length, 0, TriState.False, TriState.False, TriState.True) & " numbers."
-            Me.btnScrub.Enabled = True
+            Me.btnScrub.Enabled = lstDNCLists.Items.Count > 0
         End If
     End Sub
 
@@ -581,7 +584,7 @@ Partial Public Class frmOne
 
     ''' <summary>
     ''' Replaces the caller's CallList with the newly chosen file. Returns False only when the
-    ''' file dialog is cancelled.
+    ''' file dialog or the phone number picker is cancelled.
     ''' </summary>
     Public Function OpenFile(ByRef CallList As CallList) As Boolean
         Dim FileDlg As OpenFileDialog
@@ -599,6 +602,10 @@ Partial Public Class frmOne
             NumberPicker = New frmSelectNumber
             NumberPicker.strFilePath = FileDlg.FileName
             NumberPicker.ShowDialog(Me)
+            If NumberPicker.DialogResult = DialogResult.Cancel Then
+                NumberPicker.Dispose()
+                Return False
+            End If
             Me.Cursor = Cursors.WaitCursor
             CallList = New CallList(NumberPicker.strFilePath, NumberPicker.intPhoneNumberStart, NumberPicker.intPhoneNumberEnd, NumberPicker.txtSampleData.Text.Length, False)
             ' The list to scrub is marked not to be imported as a DNC list.

@@ -58,23 +58,23 @@ Partial Public Class frmResults
             ' Builds "label?path?count?percent" for addListItem. For "C:\a.b\list.txt" the text
             ' before the last dot is "C:\a.b\list", and Replace starting at that dot returns
             ' "_CLEAN.txt", giving "C:\a.b\list_CLEAN.txt". A path with no dot makes Substring
-            ' throw, so Catch is used. Length must be nonzero, or CInt overflows.
+            ' throw, so Catch is used. A Length of 0 counts as 1, so that CInt does not overflow.
             Me.addListItem("Clean?" & Me._FilePath.Substring(0, InStrRev(Me._FilePath, ".") - 1) & _
                 Replace(Me._FilePath, ".", "_CLEAN.", InStrRev(Me._FilePath, ".")) & _
-                "?" & FormatNumber(Me._Clean, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & CInt(CDbl(100 * Me._Clean) / CDbl(Me._Length)) & "%")
+                "?" & FormatNumber(Me._Clean, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & CInt(CDbl(100 * Me._Clean) / CDbl(Math.Max(Me._Length, 1))) & "%")
 
             ' The DNC share is 100 minus the rounded clean share, so the two rows always total
             ' 100. With Clean=2 and Length=3 they show 67% and 33%.
             Me.addListItem("DNC?" & Me._FilePath.Substring(0, InStrRev(Me._FilePath, ".") - 1) & _
                 Replace(Me._FilePath, ".", "_DNC.", InStrRev(Me._FilePath, ".")) & _
                 "?" & FormatNumber(Me._DNC, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & _
-                (100 - CInt(CDbl(100 * Me._Clean) / CDbl(Me._Length))) & "%")
+                (100 - CInt(CDbl(100 * Me._Clean) / CDbl(Math.Max(Me._Length, 1)))) & "%")
 
         Catch
 
             ' With no extension, the suffix is appended to the whole path.
-            Me.addListItem("Clean?" & Me._FilePath & "_CLEAN" & "?" & FormatNumber(Me._Clean, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & CInt(CDbl(100 * Me._Clean) / CDbl(Me._Length)) & "%")
-            Me.addListItem("DNC?" & Me._FilePath & "_DNC" & "?" & FormatNumber(Me._DNC, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & (100 - CInt(CDbl(100 * Me._Clean) / CDbl(Me._Length))) & "%")
+            Me.addListItem("Clean?" & Me._FilePath & "_CLEAN" & "?" & FormatNumber(Me._Clean, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & CInt(CDbl(100 * Me._Clean) / CDbl(Math.Max(Me._Length, 1))) & "%")
+            Me.addListItem("DNC?" & Me._FilePath & "_DNC" & "?" & FormatNumber(Me._DNC, 0, TriState.False, TriState.False, TriState.True) & "?approx. " & (100 - CInt(CDbl(100 * Me._Clean) / CDbl(Math.Max(Me._Length, 1)))) & "%")
 
         End Try
 

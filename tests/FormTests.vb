@@ -70,14 +70,45 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub StartupRestoresAnUnchangedListWithItsSavedCount()
-        Dim strPath As String = WriteInput("texas.txt", "7135550101 SMITH", "2145550102 JONES")
+    Public Sub StartupRestoresAnUnchangedListAndReimportsAChangedOne()
+        Dim strPath As String = WriteInput("texas.txt", "7135550101 SMITH", "2145550102 JONES"), strChanged As String = WriteInput("ohio.txt", "2125550101 DOE")
+        Dim Settings As New XMLSettings.XMLSettings.myXMLSettings("ScrubDNCPro", DataFolder & "ScrubDNCPro.xml")
+        Settings.SaveSettingStr("DNC1", "FileName", strChanged)
+        Directory.CreateDirectory(DataFolder & "DNC")
+        File.WriteAllText(DataFolder & "DNC/ohio.212", "2125550101" & vbCrLf)
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Using MainForm As New ScrubDNCPro.frmOne
             GetType(ScrubDNCPro.frmOne).GetField("mIconListManager", Flags).SetValue(MainForm, New ScrubDNCPro.IconListManager(MainForm.smallImageList, ScrubDNCPro.IconReader.IconSize.Small))
-            GetType(ScrubDNCPro.frmOne).GetMethod("AddDNCList", Flags, Nothing, {GetType(String), GetType(Integer), GetType(Integer), GetType(Integer), GetType(Date), GetType(Integer)}, Nothing).Invoke(MainForm, {strPath, 0, 10, 34, File.GetLastWriteTime(strPath), 1234})
+            GetType(ScrubDNCPro.frmOne).GetField("oXMLSettings", Flags).SetValue(MainForm, Settings)
+            Dim AddDNCList As Reflection.MethodInfo = GetType(ScrubDNCPro.frmOne).GetMethod("AddDNCList", Flags, Nothing, {GetType(String), GetType(Integer), GetType(Integer), GetType(Integer), GetType(Date), GetType(Integer)}, Nothing)
+            AddDNCList.Invoke(MainForm, {strPath, 0, 10, 34, File.GetLastWriteTime(strPath), 1234})
+            Using objAnswer As Timer = Answering(Nothing, False)
+                AddDNCList.Invoke(MainForm, {strChanged, 0, 10, 15, File.GetLastWriteTime(strChanged).AddMinutes(-1), 1})
+            End Using
+            Threading.SpinWait.SpinUntil(Function() MainForm.lstDNCLists.Items(1).SubItems.Count = 2, 10000)
 
             Assert.Equal({strPath, "1,234"}, MainForm.lstDNCLists.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(objItem) objItem.Text))
+            Assert.Equal({strChanged, "1"}, MainForm.lstDNCLists.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(objItem) objItem.Text))
+        End Using
+        Settings = New XMLSettings.XMLSettings.myXMLSettings("ScrubDNCPro", DataFolder & "ScrubDNCPro.xml")
+        Assert.Equal({strChanged}, Settings.GetSectionNames().Select(Function(strSection) Settings.GetSettingStr(strSection, "FileName", "")))
+        Assert.Equal({"2125550101"}, File.ReadAllLines(DataFolder & "DNC/ohio.212"))
+    End Sub
+
+    <Fact>
+    Public Sub CancellingThePickerChoosesNoCallList()
+        Using MainForm As New ScrubDNCPro.frmOne, objAnswer As Timer = Answering(WriteInput("calls.csv", "Name,Phone", "Lee,2125550001"), True)
+            Dim List As ScrubDNCPro.CallList = Nothing
+            Assert.False(MainForm.OpenFile(List))
+            Assert.Null(List)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultsOfAnEmptyListShowBothFiles()
+        Using ResultsForm As New ScrubDNCPro.frmResults With {.FilePath = InputFolder & "calls.csv"}
+            ResultsForm.Show()
+            Assert.Equal({InputFolder & "calls_CLEAN.csv", InputFolder & "calls_DNC.csv"}, ResultsForm.ListView1.Items.Cast(Of ListViewItem).Select(Function(objItem) objItem.SubItems(1).Text))
         End Using
     End Sub
 

@@ -27,6 +27,18 @@ Public Module TestFiles
         End Using
     End Function
 
+    ' Answers the dialog on top at each tick: the file dialog opens strPath, the picker takes
+    ' Cancel where blnCancel, and the rest take their accept button.
+    Public Function Answering(ByVal strPath As String, ByVal blnCancel As Boolean) As Timer
+        Answering = New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler Answering.Tick, Sub()
+                                       Dim objForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(objOpen) objOpen.Modal)
+                                       If objForm Is Nothing Then Exit Sub
+                                       If TypeOf objForm.ActiveControl Is ComboBox Then objForm.ActiveControl.Text = strPath
+                                       If blnCancel AndAlso TypeOf objForm Is ScrubDNCPro.frmSelectNumber Then objForm.CancelButton.PerformClick() Else objForm.AcceptButton.PerformClick()
+                                   End Sub
+    End Function
+
     Public Function ImportDNCList(ByVal strPath As String) As Integer
         Dim List As ScrubDNCPro.CallList = PickNumber(strPath)
         AddHandler List.DetermineFormatComplete, Sub(sender As Object, e As ScrubDNCPro.DNCEventArgs) ImportDNCList = e.Records
