@@ -85,7 +85,8 @@ Public Class FormTests
             Using objAnswer As Timer = Answering(Nothing, False)
                 AddDNCList.Invoke(MainForm, {strChanged, 0, 10, 15, File.GetLastWriteTime(strChanged).AddMinutes(-1), 1})
             End Using
-            Threading.SpinWait.SpinUntil(Function() MainForm.lstDNCLists.Items(1).SubItems.Count = 2, 10000)
+            ' The re-import's completion handler ends by putting the cursor back.
+            Threading.SpinWait.SpinUntil(Function() MainForm.Cursor = Cursors.Default, 10000)
 
             Assert.Equal({strPath, "1,234"}, MainForm.lstDNCLists.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(objItem) objItem.Text))
             Assert.Equal({strChanged, "1"}, MainForm.lstDNCLists.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(objItem) objItem.Text))
