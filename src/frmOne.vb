@@ -238,8 +238,8 @@ Partial Public Class frmOne
 
             Dim FileIndex As Integer = nFileName.LastIndexOf(IO.Path.DirectorySeparatorChar)
             Dim ExtensionIndex As Integer = nFileName.LastIndexOf(".")
-            ' With no dot in the name, the whole text after the last backslash becomes the
-            ' base name. With no backslash, FileIndex is -1 and the name starts at 0.
+            ' With no dot in the name, the whole text after the last folder separator becomes the
+            ' base name. With no separator, FileIndex is -1 and the name starts at 0.
             If ExtensionIndex = -1 Then ExtensionIndex = nFileName.Length
             'Remove from xml
             Dim strDNCPath As String = CodeBase & "DNC" & IO.Path.DirectorySeparatorChar
