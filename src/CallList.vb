@@ -982,7 +982,7 @@ Public Class CallList
         Dim intListCount As Integer = 0
         Dim strAppPath As String
         Dim intFirstLine, intTempLine, intPosCounter, intCount As Integer
-        Dim strNewListPath, strOldListPath As String
+        Dim strCleanListPath, strDNCListPath As String
         Dim objLists As ArrayList
         Dim strFileSearch() As String
         Dim strListFile As String
@@ -992,8 +992,8 @@ Public Class CallList
         Dim nTrueList As Integer
         Dim blnFirstRun As Boolean
         Dim intClean, intDNC As Integer
-        Dim objStream As StreamWriter
         Dim objCleanStream As StreamWriter
+        Dim objDNCStream As StreamWriter
         Dim objNewList As CallList
         Dim objTempLists As CallList
 
@@ -1005,14 +1005,14 @@ Public Class CallList
             ' "_CLEAN.". For example, "C:\lists\calls.csv" becomes "C:\lists\calls_CLEAN.csv".
             ' Replace with a start position returns only the text from that position onward, which
             ' is why the prefix is added back.
-            strNewListPath = strFilePath.Substring(0, InStrRev(strFilePath, ".") - 1) & Replace(strFilePath, ".", "_CLEAN.", InStrRev(strFilePath, "."))
-            strOldListPath = strFilePath.Substring(0, InStrRev(strFilePath, ".") - 1) & Replace(strFilePath, ".", "_DNC.", InStrRev(strFilePath, "."))
+            strCleanListPath = strFilePath.Substring(0, InStrRev(strFilePath, ".") - 1) & Replace(strFilePath, ".", "_CLEAN.", InStrRev(strFilePath, "."))
+            strDNCListPath = strFilePath.Substring(0, InStrRev(strFilePath, ".") - 1) & Replace(strFilePath, ".", "_DNC.", InStrRev(strFilePath, "."))
 
         Catch
             ' A path with no dot makes InStrRev return 0, so Substring(0, -1) throws and the
             ' suffix is simply appended.
-            strNewListPath = strFilePath & "_CLEAN"
-            strOldListPath = strFilePath & "_DNC"
+            strCleanListPath = strFilePath & "_CLEAN"
+            strDNCListPath = strFilePath & "_DNC"
 
         End Try
 
@@ -1194,13 +1194,12 @@ Public Class CallList
                 'Write output files
                 Try
                     ' The first batch creates or overwrites both files; later batches append to
-                    ' them. objStream writes to the _CLEAN path and objCleanStream writes to the
-                    ' _DNC path.
-                    objStream = New StreamWriter(strNewListPath, Not blnFirstRun)
-                    objCleanStream = New StreamWriter(strOldListPath, Not blnFirstRun)
+                    ' them.
+                    objCleanStream = New StreamWriter(strCleanListPath, Not blnFirstRun)
+                    objDNCStream = New StreamWriter(strDNCListPath, Not blnFirstRun)
                     If blnFirstRun AndAlso boolHasHeader Then
+                        objDNCStream.WriteLine(strHeader)
                         objCleanStream.WriteLine(strHeader)
-                        objStream.WriteLine(strHeader)
                     End If
 
                     ' intExported counts every line across all batches and is not reset here. In
@@ -1214,12 +1213,12 @@ Public Class CallList
                         Do While arrNewListNumbers(intPosCounter) IsNot Nothing
                             If arrExported(intPosCounter) = True Then
                                 If intExported < 100 Then
-                                    objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                    objDNCStream.WriteLine(arrNewListNumbers(intPosCounter))
                                 End If
                                 intDNC += 1
                             Else
                                 If intExported < 100 Then
-                                    objStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                    objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
                                 End If
                                 intClean += 1
                             End If
@@ -1230,25 +1229,25 @@ Public Class CallList
 
                         ' The last pass reads no lines and adds no second notice.
                         If intListTotalLineCount > 0 Then
+                            objDNCStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
                             objCleanStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
-                            objStream.WriteLine("*** THIS FILE WAS GENERATED WITH A TRIAL VERSION OF SCRUB DNC AND IS NOT COMPLETE. PLEASE REGISTER FOR COMPLETE SCRUBBING. http://www.registerhere.example ***")
                         End If
                     Else
                         intPosCounter = 0
                         Do While arrNewListNumbers(intPosCounter) IsNot Nothing
                             If arrExported(intPosCounter) = True Then
-                                objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                objDNCStream.WriteLine(arrNewListNumbers(intPosCounter))
                                 intDNC += 1
                             Else
-                                objStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
                                 intClean += 1
                             End If 'marked or not marked
                             intPosCounter += 1
                             If intPosCounter > PhoneNumberCache Then Exit Do
                         Loop
                     End If
-                    objStream.Close()
                     objCleanStream.Close()
+                    objDNCStream.Close()
                 Catch
                     MessageBox.Show("ERROR (LINE " & Err.Erl & "):" & Err.Description, "Write File Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
