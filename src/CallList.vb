@@ -971,11 +971,11 @@ Public Class CallList
     Public Sub Scrub()
         Dim arrPhoneNumbers(PhoneNumberCache + 1) As Long
         Dim arrTempNumbers(PhoneNumberCache + 1) As Long
-        Dim arrNewListNumbers(PhoneNumberCache + 1) As String
+        Dim arrListLines(PhoneNumberCache + 1) As String
         Dim nCurrAreaCode As Int16 = -1
         Dim nPrevAreaCode As Int16 = -1
         Dim nSubAreaCode As Int16 = -1
-        Dim arrExported(PhoneNumberCache) As Boolean
+        Dim arrOnDNCList(PhoneNumberCache) As Boolean
         Dim intListTotalLineCount As Integer = 0
         Dim intIterations As Integer = 0
         Dim intTempCount As Integer = 0
@@ -986,16 +986,16 @@ Public Class CallList
         Dim objLists As ArrayList
         Dim strFileSearch() As String
         Dim strListFile As String
-        Dim intFileName As Integer
+        Dim intFileSlash As Integer
         Dim nPrevSubAreaCode As Int16
-        Dim strTrueListDir As String
-        Dim nTrueList As Integer
+        Dim strDNCListDir As String
+        Dim nWarnedAreaCode As Integer
         Dim blnFirstRun As Boolean
         Dim intClean, intDNC As Integer
         Dim objCleanStream As StreamWriter
         Dim objDNCStream As StreamWriter
         Dim objNewList As CallList
-        Dim objTempLists As CallList
+        Dim objDNCList As CallList
 
         '--------------------------------------------------------------------------------------------------------------
         'Create new file name for output list(s)
@@ -1019,35 +1019,35 @@ Public Class CallList
         '-----------------------------------------------------------------------------------------------------------------
         Dim objAssembly As New AssemblyInfo
         strAppPath = Replace(Replace(Replace(Replace(objAssembly.CodeBase, "file:///", ""), "/bin", ""), objAssembly.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
-        strTrueListDir = strAppPath & "DNC" & IO.Path.DirectorySeparatorChar
+        strDNCListDir = strAppPath & "DNC" & IO.Path.DirectorySeparatorChar
 
         '-----------------------------------------------------------------------------------------------------------------
         objLists = New ArrayList
         blnFirstRun = True 'True = First Run, False = Not First Run
         intClean = 0
         intDNC = 0
-        nTrueList = -1
+        nWarnedAreaCode = -1
         nPrevSubAreaCode = -1
 
         Try
             timeStart = Now
             Do
-                'Reset arrExported to all false
+                'Reset arrOnDNCList to all false
                 intCount = 0
                 Do
-                    arrExported(intCount) = False
+                    arrOnDNCList(intCount) = False
                     intCount += 1
                 Loop While intCount <= PhoneNumberCache
                 nCurrAreaCode = -1
                 nPrevAreaCode = -1
                 nSubAreaCode = -1
 
-                intListTotalLineCount = CreatePhoneArray(intIterations, PhoneNumberCache, arrPhoneNumbers, arrNewListNumbers) 'lines of raw file
+                intListTotalLineCount = CreatePhoneArray(intIterations, PhoneNumberCache, arrPhoneNumbers, arrListLines) 'lines of raw file
                 intIterations += intListTotalLineCount
                 ' Sorting the line texts with their numbers as keys keeps each line paired with
-                ' its number. As a result, arrExported indexes sorted positions, and both output
+                ' its number. As a result, arrOnDNCList indexes sorted positions, and both output
                 ' files come out ordered by phone number, not by input order.
-                Array.Sort(arrPhoneNumbers, arrNewListNumbers, 0, intListTotalLineCount)
+                Array.Sort(arrPhoneNumbers, arrListLines, 0, intListTotalLineCount)
 
                 intPosCounter = 0
                 Do 'position in raw list
@@ -1070,12 +1070,12 @@ Public Class CallList
                         intFirstLine = intPosCounter
                         ' Import names each split file "<list name>.<area code>", so this pattern
                         ' finds every imported list covering nCurrAreaCode.
-                        strFileSearch = System.IO.Directory.GetFiles(strTrueListDir, "*." & nCurrAreaCode)
+                        strFileSearch = System.IO.Directory.GetFiles(strDNCListDir, "*." & nCurrAreaCode)
                         If strFileSearch.Length < 1 Then 'there are no lists for the area code found item
                             ' 555 is the area code of the 5555555555 value stored for lines
                             ' without a usable number, so those lines never raise this warning.
-                            ' nTrueList remembers only the most recently warned area code.
-                            If nTrueList <> nCurrAreaCode And nCurrAreaCode <> 555 Then
+                            ' nWarnedAreaCode remembers only the most recently warned area code.
+                            If nWarnedAreaCode <> nCurrAreaCode And nCurrAreaCode <> 555 Then
                                 Dim strState As String
                                 Dim objReader As New StreamReader(strAppPath & "areacodes.csv")
                                 ' The first line of areacodes.csv is read and discarded before the
@@ -1106,7 +1106,7 @@ Public Class CallList
                                     "Information regarding obtaining a DNC List for the state of " & strReply(1) & " can be found by selecting ""State DNC Lists"" from the ""DNC Information"" menu." & vbCrLf & vbCrLf & _
                                     "As a result, all numbers in the """ & nCurrAreaCode & """ area code will be marked as CLEAN.", _
                                     strReply(1) & " Area Code " & nCurrAreaCode & " Not Imported", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                                nTrueList = nCurrAreaCode
+                                nWarnedAreaCode = nCurrAreaCode
                             End If
                             ' With no DNC file for this area code, the number stays unmarked and
                             ' is therefore written as clean. The scan then moves forward one
@@ -1117,9 +1117,9 @@ Public Class CallList
                             'there are lists to imported for this areacode
                             objLists = New ArrayList 'clean out lists
                             For Each strListFile In strFileSearch
-                                intFileName = strListFile.LastIndexOf(IO.Path.DirectorySeparatorChar)
+                                intFileSlash = strListFile.LastIndexOf(IO.Path.DirectorySeparatorChar)
 
-                                strListFile = strListFile.Substring(intFileName + 1)
+                                strListFile = strListFile.Substring(intFileSlash + 1)
                                 ' nCurrAreaCode is Int16, so this resolves to the area-code
                                 ' overload. The last four characters (the dot and the three-digit
                                 ' area code) are cut, so "DNC_List_CA.212" is logged as
@@ -1133,7 +1133,7 @@ Public Class CallList
                                 ' differing from 10, which keeps the end offset from being
                                 ' trimmed. SkipImport True stops the DNC file from being split
                                 ' again into the DNC directory.
-                                objNewList = New CallList(strTrueListDir & strListFile, 0, 10, 55, True)
+                                objNewList = New CallList(strDNCListDir & strListFile, 0, 10, 55, True)
                                 objNewList.DetermineFormat()
                                 objLists.Add(objNewList)
                             Next
@@ -1141,20 +1141,20 @@ Public Class CallList
                     End If
 
                     'Loop through each list in the DNC directory for this areacode
-                    For Each objTempLists In objLists
+                    For Each objDNCList In objLists
                         'For each item, activate the list and get all file arrays
                         Do
                             ' intListCount is shared by all DNC lists and is reset to 0 after each
                             ' pass. A list whose reader is still Nothing is opened from its first
                             ' line, whatever intListCount holds. Each DNC batch is compared
                             ' against the current area-code run.
-                            intTempCount = objTempLists.CreatePhoneArray(intListCount, PhoneNumberCache, arrTempNumbers)
+                            intTempCount = objDNCList.CreatePhoneArray(intListCount, PhoneNumberCache, arrTempNumbers)
                             intListCount += intTempCount
                             Array.Sort(arrTempNumbers, 0, intTempCount)
 
                             'Set NextSubAreaCode
                             If intPosCounter Mod PhoneNumberCache > 0 Then nSubAreaCode = CShort(Math.Floor(arrPhoneNumbers(intPosCounter - 1) / 10000000))
-                            If nSubAreaCode = nTrueList OrElse nPrevSubAreaCode = CShort(Math.Floor(arrPhoneNumbers(intPosCounter) / 10000000)) Then nSubAreaCode = CShort(Math.Floor(arrPhoneNumbers(intPosCounter) / 10000000))
+                            If nSubAreaCode = nWarnedAreaCode OrElse nPrevSubAreaCode = CShort(Math.Floor(arrPhoneNumbers(intPosCounter) / 10000000)) Then nSubAreaCode = CShort(Math.Floor(arrPhoneNumbers(intPosCounter) / 10000000))
 
                             'compare file numbers to main list
                             For intTempLine = intFirstLine To PhoneNumberCache
@@ -1170,7 +1170,7 @@ Public Class CallList
                                 ' marked.
                                 If arrPhoneNumbers(intTempLine) > 0 _
                                         AndAlso Array.BinarySearch(arrTempNumbers, 0, intTempCount, arrPhoneNumbers(intTempLine)) >= 0 Then _
-                                        arrExported(intTempLine) = True
+                                        arrOnDNCList(intTempLine) = True
 
                                 nSubAreaCode = nCurrAreaCode
                                 nPrevAreaCode = nCurrAreaCode
@@ -1181,7 +1181,7 @@ Public Class CallList
 
                             'get next file array
                         Loop While intTempCount > 1
-                    Next objTempLists
+                    Next objDNCList
                     'Next list
                     If intTempLine = 0 Then intPosCounter -= 1
                     intListCount = 0
@@ -1210,15 +1210,15 @@ Public Class CallList
                         intPosCounter = 0
                         ' The loop stops at the first Nothing, which is the padding
                         ' CreatePhoneArray places after the last line it read.
-                        Do While arrNewListNumbers(intPosCounter) IsNot Nothing
-                            If arrExported(intPosCounter) = True Then
+                        Do While arrListLines(intPosCounter) IsNot Nothing
+                            If arrOnDNCList(intPosCounter) = True Then
                                 If intExported < 100 Then
-                                    objDNCStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                    objDNCStream.WriteLine(arrListLines(intPosCounter))
                                 End If
                                 intDNC += 1
                             Else
                                 If intExported < 100 Then
-                                    objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                    objCleanStream.WriteLine(arrListLines(intPosCounter))
                                 End If
                                 intClean += 1
                             End If
@@ -1234,12 +1234,12 @@ Public Class CallList
                         End If
                     Else
                         intPosCounter = 0
-                        Do While arrNewListNumbers(intPosCounter) IsNot Nothing
-                            If arrExported(intPosCounter) = True Then
-                                objDNCStream.WriteLine(arrNewListNumbers(intPosCounter))
+                        Do While arrListLines(intPosCounter) IsNot Nothing
+                            If arrOnDNCList(intPosCounter) = True Then
+                                objDNCStream.WriteLine(arrListLines(intPosCounter))
                                 intDNC += 1
                             Else
-                                objCleanStream.WriteLine(arrNewListNumbers(intPosCounter))
+                                objCleanStream.WriteLine(arrListLines(intPosCounter))
                                 intClean += 1
                             End If 'marked or not marked
                             intPosCounter += 1
