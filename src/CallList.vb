@@ -34,7 +34,7 @@ Public Class CallList
     Private intTotalLength As Integer
     Private intIndex As Integer
     Private intSettingsIndex As Integer
-    Private intSkipImport As Boolean
+    Private blnSkipImport As Boolean
     Private blnSuppressMessages As Boolean = False
     Friend WithEvents ActiveLock1 As ActiveLock.NET.ActiveLockNET
     Private _position As Long
@@ -53,7 +53,7 @@ Public Class CallList
         intPhoneNumberStart = PhoneNumberStart
         intPhoneNumberEnd = PhoneNumberEnd
         intTotalLength = TotalLength
-        intSkipImport = SkipImport
+        blnSkipImport = SkipImport
 
         tmrProgress = New System.Timers.Timer(333)
         ActiveLock1 = New ActiveLock.NET.ActiveLockNET
@@ -292,7 +292,7 @@ Public Class CallList
                 Dim strNonHeaderLine As String
                 Dim intI, intJ As Integer
                 Dim intColumnCount, intCharPosition, intStartPosition As Integer
-                Dim blnIsPhoneNumber As Boolean
+                Dim blnStartQuoteSet As Boolean
 
                 boolHasHeader = True
                 strHeader = strHeaderLine
@@ -374,15 +374,13 @@ Public Class CallList
 
                             '----------------------------------------------------------------------------------------
                             'Well....first off, I need to determine what the column number is!
-                            intColumnCount = 0
-                            blnIsPhoneNumber = False
                             Dim c As Char = CType(strDelimiter, Char)
                             Dim q As Char = CType(strQualifier, Char)
                             ' For column counting, the qualifier always defaults to the double
                             ' quote.
                             If q = Nothing Then q = """"c
                             intColumnCount = 0
-                            blnIsPhoneNumber = False
+                            blnStartQuoteSet = False
                             intStartPosition = 0
 
                             ' Delimiters outside qualifiers are counted from line start through
@@ -391,22 +389,22 @@ Public Class CallList
                             ' ending, it joins one more line if a qualifier is still open.
                             Do
                                 For intCharPosition = intStartPosition To intPhoneNumberStart
-                                    If strHeaderLine.Chars(intCharPosition) = c AndAlso blnIsPhoneNumber = False Then
+                                    If strHeaderLine.Chars(intCharPosition) = c AndAlso blnStartQuoteSet = False Then
                                         intColumnCount += 1
                                     ElseIf strHeaderLine.Chars(intCharPosition) = q Then
-                                        If blnIsPhoneNumber Then
+                                        If blnStartQuoteSet Then
                                             If (intCharPosition + 1) < strHeaderLine.Length AndAlso strHeaderLine.Chars(intCharPosition + 1) = q Then
                                                 intCharPosition += 1
                                             Else
-                                                blnIsPhoneNumber = False
+                                                blnStartQuoteSet = False
                                             End If
                                         Else
-                                            blnIsPhoneNumber = True
+                                            blnStartQuoteSet = True
                                         End If
                                     End If
                                 Next
 
-                                If blnIsPhoneNumber Then
+                                If blnStartQuoteSet Then
                                     strHeaderLine &= vbCrLf & objTextReader.ReadLine
 
                                     If intCharPosition > intPhoneNumberStart Then
@@ -415,7 +413,7 @@ Public Class CallList
                                         intStartPosition = intCharPosition
                                     End If
                                 End If
-                            Loop While blnIsPhoneNumber
+                            Loop While blnStartQuoteSet
 
                             intColumnNumber = intColumnCount
 
@@ -463,7 +461,7 @@ Public Class CallList
                     If boolHasHeader Then intLength -= 1
                     objTextReader2.Close()
 
-                ElseIf intSkipImport <> True Then
+                ElseIf blnSkipImport <> True Then
                     intLength = Import()
                 Else
                     ' -1 means the file was not imported.
