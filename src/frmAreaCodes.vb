@@ -14,7 +14,7 @@ Public Class frmAreaCodes
     Private Sub frmAreaCodes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim objAssemblyInfo As New AssemblyInfo
-        Dim sPath As String = Replace(Replace(Replace(Replace(objAssemblyInfo.CodeBase, "file:///", "", 1, -1, CompareMethod.Binary), "/bin", "", 1, -1, CompareMethod.Binary), objAssemblyInfo.AsmName & ".exe", "", 1, -1, CompareMethod.Binary), "/", IO.Path.DirectorySeparatorChar, 1, -1, CompareMethod.Binary)
+        Dim sPath As String = Replace(Replace(Replace(Replace(objAssemblyInfo.CodeBase, "file:///", ""), "/bin", ""), objAssemblyInfo.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
 
         Dim objCSV As New ScrubDNCPro.CSVDataTable
         objCSV.ParseCSVFile(sPath & "areacodes.csv")

@@ -535,7 +535,7 @@ Partial Public Class frmOne
                     strTimeRemaining = intEstTimeRemaining.ToString & " Seconds"
                 Else
                     ' For example, 125 seconds shows as "2 Minutes 5 Seconds".
-                    strTimeRemaining = Math.Floor(intEstTimeRemaining / 60).ToString & " Minutes " & Math.Floor(CDbl(intEstTimeRemaining Mod 60)).ToString & " Seconds"
+                    strTimeRemaining = Math.Floor(intEstTimeRemaining / 60).ToString & " Minutes " & (intEstTimeRemaining Mod 60).ToString & " Seconds"
                 End If
                 StatusBarPanel1.Text = "   " & CInt(100 * e.PercentComplete) & "% Complete, " & strTimeRemaining & " Remaining..."
             End If
