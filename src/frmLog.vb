@@ -10,18 +10,18 @@ Public Class frmLog
             Dim ApplicationLocation As String = Replace(Replace(Replace(Replace(asm.CodeBase, "file:///", ""), "/bin", ""), asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
             If System.IO.File.Exists(ApplicationLocation & "scrubbing.log") Then
 
-                Dim x As System.IO.TextReader = New System.IO.StreamReader(ApplicationLocation & "scrubbing.log")
-                x = System.IO.TextReader.Synchronized(x)
-                Dim strX As String = x.ReadLine
+                Dim objReader As System.IO.TextReader = New System.IO.StreamReader(ApplicationLocation & "scrubbing.log")
+                objReader = System.IO.TextReader.Synchronized(objReader)
+                Dim strLine As String = objReader.ReadLine
                 Dim txt As String
 
-                While Not strX Is Nothing
-                    txt = txt & strX & vbCrLf
-                    strX = x.ReadLine
+                While Not strLine Is Nothing
+                    txt = txt & strLine & vbCrLf
+                    strLine = objReader.ReadLine
                 End While
                 TextBox1.Text &= txt
-                x.Close()
-                x = Nothing
+                objReader.Close()
+                objReader = Nothing
 
                 TextBox1.Focus()
                 ' Selecting the last character and scrolling to it brings the end of the log into

@@ -126,16 +126,16 @@ Partial Public Class frmResults
 
         Try
 
-            Dim asmName As New AssemblyInfo
-            Dim curDir As String = Replace(Replace(Replace(Replace(asmName.CodeBase, "file:///", ""), "/bin", ""), asmName.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
-            Dim assForm As frmLog
+            Dim Asm As New AssemblyInfo
+            Dim CodeBase As String = Replace(Replace(Replace(Replace(Asm.CodeBase, "file:///", ""), "/bin", ""), Asm.AsmName & ".exe", ""), "/", IO.Path.DirectorySeparatorChar)
+            Dim LogForm As frmLog
 
-            If System.IO.File.Exists(curDir & "scrubbing.log") Then
+            If System.IO.File.Exists(CodeBase & "scrubbing.log") Then
 
-                assForm = New frmLog
-                assForm.ShowDialog(Me)
+                LogForm = New frmLog
+                LogForm.ShowDialog(Me)
                 ' A form shown with ShowDialog is not disposed by closing it.
-                assForm.Dispose()
+                LogForm.Dispose()
 
             Else
                 MessageBox.Show("Your log file is currently empty.", "Log Empty", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -184,17 +184,17 @@ Public Class frmSelectNumber
                     Exit For
                 End If
 
-                Dim strCurCharacter As Char
-                strCurCharacter = CChar(strPhoneNumber.Chars(i))
+                Dim chrCurCharacter As Char
+                chrCurCharacter = strPhoneNumber.Chars(i)
 
-                If Char.IsDigit(strCurCharacter) Then
+                If Char.IsDigit(chrCurCharacter) Then
                     intUsableDigits = intUsableDigits + 1
                 Else
 
                     ' A leading non-digit must be "(" unless character 4 is ")". Chars(4) throws
                     ' on text shorter than 5, which gives False.
                     If i = 0 Then
-                        If strCurCharacter <> CChar("(") Then
+                        If chrCurCharacter <> CChar("(") Then
                             If strPhoneNumber.Chars(4) <> CChar(")") Then
                                 blnError = True
                                 Exit For
@@ -206,11 +206,11 @@ Public Class frmSelectNumber
                     ' 5 and 9). Non-digits at other positions are only checked against the control
                     ' characters below.
                     If i = 3 Then
-                        If strCurCharacter <> CChar(".") Then
-                            If strCurCharacter <> CChar("/") Then
-                                If strCurCharacter <> CChar("-") Then
-                                    If strCurCharacter <> CChar(" ") Then
-                                        If strCurCharacter <> CChar(",") Then
+                        If chrCurCharacter <> CChar(".") Then
+                            If chrCurCharacter <> CChar("/") Then
+                                If chrCurCharacter <> CChar("-") Then
+                                    If chrCurCharacter <> CChar(" ") Then
+                                        If chrCurCharacter <> CChar(",") Then
                                             blnError = True
                                             Exit For
                                         End If
@@ -221,14 +221,14 @@ Public Class frmSelectNumber
                     End If
 
                     If i = 5 Then
-                        If strCurCharacter <> CChar(" ") Then
+                        If chrCurCharacter <> CChar(" ") Then
                             blnError = True
                             Exit For
                         End If
                     End If
 
                     If i = 7 Then
-                        If strCurCharacter <> CChar(".") Then
+                        If chrCurCharacter <> CChar(".") Then
                             If strPhoneNumber.Substring(7, 1) <> "-" Then
                                 blnError = True
                                 Exit For
@@ -237,14 +237,14 @@ Public Class frmSelectNumber
                     End If
 
                     If i = 8 Then
-                        If strCurCharacter <> CChar("-") Then
+                        If chrCurCharacter <> CChar("-") Then
                             blnError = True
                             Exit For
                         End If
                     End If
 
                     If i = 9 Then
-                        If strCurCharacter <> CChar("-") Then
+                        If chrCurCharacter <> CChar("-") Then
                             blnError = True
                             Exit For
                         End If
@@ -253,13 +253,13 @@ Public Class frmSelectNumber
 
                     ' A non-digit in the last position makes Substring(i, 2) throw, so that text
                     ' is also rejected.
-                    If strCurCharacter = CChar(Microsoft.VisualBasic.vbTab) Then
+                    If chrCurCharacter = CChar(Microsoft.VisualBasic.vbTab) Then
                         blnError = True
                         Exit For
-                    ElseIf strCurCharacter = CChar(Microsoft.VisualBasic.vbCr) Then
+                    ElseIf chrCurCharacter = CChar(Microsoft.VisualBasic.vbCr) Then
                         blnError = True
                         Exit For
-                    ElseIf strCurCharacter = CChar(Microsoft.VisualBasic.vbLf) Then
+                    ElseIf chrCurCharacter = CChar(Microsoft.VisualBasic.vbLf) Then
                         blnError = True
                         Exit For
                     ElseIf strPhoneNumber.Substring(i, 2) = Microsoft.VisualBasic.vbCrLf Then

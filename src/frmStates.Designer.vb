@@ -19,38 +19,38 @@ Partial Class frmStates
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents dgAreaCodes As System.Windows.Forms.DataGrid
+    Friend WithEvents dgStates As System.Windows.Forms.DataGrid
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmStates))
-        Me.dgAreaCodes = New System.Windows.Forms.DataGrid
-        CType(Me.dgAreaCodes, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.dgStates = New System.Windows.Forms.DataGrid
+        CType(Me.dgStates, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'dgAreaCodes
+        'dgStates
         '
-        Me.dgAreaCodes.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.dgStates.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgAreaCodes.CaptionText = "State DNC List Ordering Informaiton - Updated May 21, 2004"
-        Me.dgAreaCodes.DataMember = ""
-        Me.dgAreaCodes.FlatMode = True
-        Me.dgAreaCodes.HeaderForeColor = System.Drawing.SystemColors.ControlText
-        Me.dgAreaCodes.Location = New System.Drawing.Point(0, 0)
-        Me.dgAreaCodes.Name = "dgAreaCodes"
-        Me.dgAreaCodes.ReadOnly = True
-        Me.dgAreaCodes.Size = New System.Drawing.Size(496, 416)
-        Me.dgAreaCodes.TabIndex = 0
+        Me.dgStates.CaptionText = "State DNC List Ordering Informaiton - Updated May 21, 2004"
+        Me.dgStates.DataMember = ""
+        Me.dgStates.FlatMode = True
+        Me.dgStates.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.dgStates.Location = New System.Drawing.Point(0, 0)
+        Me.dgStates.Name = "dgStates"
+        Me.dgStates.ReadOnly = True
+        Me.dgStates.Size = New System.Drawing.Size(496, 416)
+        Me.dgStates.TabIndex = 0
         '
         'frmStates
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 14)
         Me.ClientSize = New System.Drawing.Size(496, 414)
-        Me.Controls.Add(Me.dgAreaCodes)
+        Me.Controls.Add(Me.dgStates)
         Me.Font = New System.Drawing.Font("Tahoma", 11.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.World, CType(0, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmStates"
         Me.Text = "State DNC Lists"
-        CType(Me.dgAreaCodes, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgStates, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

@@ -18,7 +18,7 @@ Public Class frmStates
 
         dtTable = New CSVDataTable
         dtTable.ParseCSVFile(strAppPath & "states.csv")
-        Me.dgAreaCodes.DataSource = dtTable
+        Me.dgStates.DataSource = dtTable
 
     End Sub
 

@@ -65,7 +65,7 @@ Public Class FormTests
             Dim objCodes As DataTable = AreaCodesForm.dgAreaCodes.DataSource
             Assert.Equal("Area Code", objCodes.Columns(0).ColumnName)
             Assert.Contains(objCodes.Rows.Cast(Of DataRow), Function(objRow) objRow(0) = "212" AndAlso objRow(1) = "New York")
-            Assert.Equal({"New York", "NY", "Registry, national", "Ohio", "OH", ""}, CType(StatesForm.dgAreaCodes.DataSource, DataTable).Rows.Cast(Of DataRow).SelectMany(Function(objRow) objRow.ItemArray))
+            Assert.Equal({"New York", "NY", "Registry, national", "Ohio", "OH", ""}, CType(StatesForm.dgStates.DataSource, DataTable).Rows.Cast(Of DataRow).SelectMany(Function(objRow) objRow.ItemArray))
         End Using
     End Sub
 
